@@ -251,7 +251,7 @@ Public Class c_enemy
     ''' </summary>
     Public Sub 画面表示(ByVal g As Graphics)
         If 生存確認 <> 消滅 Then
-            g.DrawImage(画像, x - Form1.スクロール位置x, y - Form1.スクロール位置y, 画像.Width, 画像.Height)
+            g.DrawImage(画像, CInt(x - Form1.スクロール位置x), CInt(y - Form1.スクロール位置y), 画像.Width, 画像.Height)
 
         End If
     End Sub
