@@ -125,6 +125,8 @@ Public Class GameTests
         Assert.Equal(3, Form1.イェア.残機)
         フレーム(19)
         Assert.Equal(0, Form1.イェア.無敵時間)
+        '二匹に同時に触っても減るのは一機
+        Form1.enemy(16).x = くま.x
         イェアを置く(くま.x, 440)
         フレーム(1)
         Assert.Equal(2, Form1.イェア.残機)
