@@ -61,9 +61,8 @@ Public Class Form1
             End With
             '画像は data/e種類_状態.png、その種類が見せる状態の分だけある
             For i = c_enemy.生きる画像 To c_enemy.第三の姿
-                If IO.File.Exists(データフォルダ & "e" & 種類 & "_" & i & ".png") Then
-                    敵の画像(種類, i) = Image.FromFile(データフォルダ & "e" & 種類 & "_" & i & ".png")
-                End If
+                Dim 画像パス As String = データフォルダ & "e" & 種類 & "_" & i & ".png"
+                If IO.File.Exists(画像パス) Then 敵の画像(種類, i) = Image.FromFile(画像パス)
             Next
         Next
         弾の画像(c_weapon.弾の種類_銃, 0) = Image.FromFile(データフォルダ & "tama.png")
