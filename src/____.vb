@@ -314,7 +314,7 @@ Public Class c_enemy
         For i = 1 To Form1.物体の合計
             接触した = Form1.enemy(i)
             If (i <> 番号) Then
-                If 接触した.接触判定あり = 0 Then
+                If 接触した.接触判定あり = 0 Or 接触した.生存確認 = 消滅 Then
                     Continue For
                 End If
                 ' The whole boxes are tested first; the thin edge strips below then decide which

@@ -85,6 +85,10 @@ Public Class GameTests
         Assert.Equal(440.0, だんご.y)
         Assert.Equal(2226.0, だんご.x)
         Assert.Same(Form1.敵の画像(c_enemy.だんご３兄弟, c_enemy.第二の姿), だんご.画像)
+        '消えた地面はもう支えない
+        Form1.enemy(2).消滅処理()
+        フレーム(1)
+        Assert.True(くま.y > 450)
     End Sub
 
     <Fact>
