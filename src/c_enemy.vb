@@ -429,9 +429,9 @@ Public Class c_enemy
                     Else
                         y = 初期位置_y
                     End If
-            ' 6 is ツチノコは近づくと動く. The speeds are never reset, so once triggered the enemy keeps
-            ' moving after the player leaves.
-            Case 6
+                Case ツチノコは近づくと動く
+                    ' The speeds are never reset, so once triggered the enemy keeps moving after the
+                    ' player leaves.
                     If (イェア.x + イェア.画像(イェア.パワーアップ状態, イェア.画像の状態).Width > x - 動き出す距離 And イェア.x < x + _
                         画像.Width + 動き出す距離) Then
                         左右移動方向 = 近づいたら動く速度
@@ -493,39 +493,33 @@ Public Class c_enemy
         ' Only enemies whose top-left corner lies inside the 800x600 view fire.
         If (生存確認 = 生きてる And Form1.スクロール位置x < x And x < Form1.スクロール位置x + 800 And Form1.スクロール位置y < y _
             And y < Form1.スクロール位置y + 600) Then
-            Dim 番号
+            Dim 弾の番号
             Dim x軸の速さ, y軸の速さ As Double
-            Dim temp_x
-            Dim temp_y
 
             Select Case 種類
                 Case 蜘蛛
                     ' 弾発射時刻 counts calls, not time. Counts divisible by 100 fire both shots,
                     ' including the first visible call at 0.
                     If 弾発射時刻 Mod 50 = 0 Then
-                        番号 = Form1.敵の弾の残弾確認()
+                        弾の番号 = Form1.敵の弾の残弾確認()
                         ' 0 means no free bullet slot, so that shot is skipped.
-                        If 番号 <> 0 Then
+                        If 弾の番号 <> 0 Then
                             x軸の速さ = -20
                             y軸の速さ = 0
-                            temp_x = x
-                            temp_y = y + 画像.Height / 2
 
-                            Form1.e_weapon(番号).初期設定(temp_x, temp_y, 0, 0, x軸の速さ, y軸の速さ)
+                            Form1.e_weapon(弾の番号).初期設定(x, y + 画像.Height / 2, c_weapon.弾の種類_銃, c_weapon.弾の動きの種類_直進, x軸の速さ, y軸の速さ)
                         End If
                     End If
 
                     If 弾発射時刻 Mod 100 = 0 Then
 
-                        番号 = Form1.敵の弾の残弾確認()
-                        If 番号 <> 0 Then
+                        弾の番号 = Form1.敵の弾の残弾確認()
+                        If 弾の番号 <> 0 Then
                             ' Each component is about 3.54, giving speed 5 toward the lower left.
                             x軸の速さ = -5 / Math.Sqrt(2)
                             y軸の速さ = 5 / Math.Sqrt(2)
-                            temp_x = x
-                            temp_y = y + 画像.Height / 2
 
-                            Form1.e_weapon(番号).初期設定(temp_x, temp_y, 0, 0, x軸の速さ, y軸の速さ)
+                            Form1.e_weapon(弾の番号).初期設定(x, y + 画像.Height / 2, c_weapon.弾の種類_銃, c_weapon.弾の動きの種類_直進, x軸の速さ, y軸の速さ)
                         End If
                     End If
                     弾発射時刻 += 1
@@ -536,36 +530,36 @@ Public Class c_enemy
                     If y <> 下の限界 Then
                         Exit Sub
                     End If
-                    Dim xxx, yyy
+                    Dim 発射位置x, 発射位置y
                     ' The three shots leave from the bottom centre: down-left, down-right and
                     ' straight down.
-                    xxx = x + 画像.Width / 2
-                    yyy = y + 画像.Height
+                    発射位置x = x + 画像.Width / 2
+                    発射位置y = y + 画像.Height
                     ' 弾発射間隔 must be nonzero for Mod.
                     If 弾発射時刻 Mod 弾発射間隔 = 0 Then
-                        番号 = Form1.敵の弾の残弾確認()
-                        If 番号 <> 0 Then
+                        弾の番号 = Form1.敵の弾の残弾確認()
+                        If 弾の番号 <> 0 Then
                             x軸の速さ = -10
                             y軸の速さ = 10
 
-                            Form1.e_weapon(番号).初期設定(xxx, yyy, 0, 0, x軸の速さ, y軸の速さ)
+                            Form1.e_weapon(弾の番号).初期設定(発射位置x, 発射位置y, c_weapon.弾の種類_銃, c_weapon.弾の動きの種類_直進, x軸の速さ, y軸の速さ)
                         End If
 
 
-                        番号 = Form1.敵の弾の残弾確認()
-                        If 番号 <> 0 Then
+                        弾の番号 = Form1.敵の弾の残弾確認()
+                        If 弾の番号 <> 0 Then
                             x軸の速さ = 10
                             y軸の速さ = 10
 
-                            Form1.e_weapon(番号).初期設定(xxx, yyy, 0, 0, x軸の速さ, y軸の速さ)
+                            Form1.e_weapon(弾の番号).初期設定(発射位置x, 発射位置y, c_weapon.弾の種類_銃, c_weapon.弾の動きの種類_直進, x軸の速さ, y軸の速さ)
                         End If
 
-                        番号 = Form1.敵の弾の残弾確認()
-                        If 番号 <> 0 Then
+                        弾の番号 = Form1.敵の弾の残弾確認()
+                        If 弾の番号 <> 0 Then
                             x軸の速さ = 0
                             y軸の速さ = 10
 
-                            Form1.e_weapon(番号).初期設定(xxx, yyy, 0, 0, x軸の速さ, y軸の速さ)
+                            Form1.e_weapon(弾の番号).初期設定(発射位置x, 発射位置y, c_weapon.弾の種類_銃, c_weapon.弾の動きの種類_直進, x軸の速さ, y軸の速さ)
                         End If
                     End If
                     弾発射時刻 += 1
