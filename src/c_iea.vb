@@ -134,12 +134,12 @@ Public Class c_iea
     End Sub
 
     Sub 当たり判定(ByVal h_enemy As c_enemy)    '敵の当たり判定
-        If h_enemy.生存確認 = 0 And Form1.範囲接触判定(x, y, 画像(パワーアップ状態, 画像の状態).Width, 画像(パワーアップ状態, 画像の状態).Height, h_enemy.x, h_enemy.y, h_enemy.画像.Width, h_enemy.画像.Height) = 1 Then
+        If h_enemy.生存確認 = c_enemy.生きてる And Form1.範囲接触判定(x, y, 画像(パワーアップ状態, 画像の状態).Width, 画像(パワーアップ状態, 画像の状態).Height, h_enemy.x, h_enemy.y, h_enemy.画像.Width, h_enemy.画像.Height) = 1 Then
             '敵と主人公がぶつかった場合
             If h_enemy.当たったら死ぬか判定 = 1 Then                       '敵に当たったら死ぬなら
                 ' Power-up absorbs one hit and gives 20 frames of invulnerability. Without
                 ' power-up the hero dies.
-                If h_enemy.生存確認 = 0 And 無敵時間 <= 0 Then             '敵が存在していて無敵時間でない場合
+                If h_enemy.生存確認 = c_enemy.生きてる And 無敵時間 <= 0 Then             '敵が存在していて無敵時間でない場合
                     If パワーアップ状態 = パワーアップ Then                 'パワーアップ状態の場合
                         パワーアップ状態 = ノーマル                         'ノーマル状態にする
                         無敵時間 = 20
@@ -156,22 +156,22 @@ Public Class c_iea
                     If h_enemy.乗れる判定 = 1 Then
                         速度_y = 1.7
                         着地中 = 1
-                        ' Riders are carried by the platform's motion, except type 3 while it is
+                        ' Riders are carried by the platform's motion, except 放物線 while it is
                         ' still waiting to start.
-                        If Not ((h_enemy.動きの種類 = 3) And (h_enemy.動き出すまでの時間 > 0)) Then
+                        If Not ((h_enemy.動きの種類 = c_enemy.放物線) And (h_enemy.動き出すまでの時間 > 0)) Then
                             x = x + h_enemy.左右移動方向
                             y = y + h_enemy.上下移動方向
                         End If
                     ElseIf h_enemy.乗れる判定 = 2 Then
-                        ' Spring: 50 px tall launches the hero and swaps in image 2. Otherwise it
-                        ' swaps back to image 0. The two 50 px shifts cancel each other.
+                        ' Spring: 50 px tall launches the hero and swaps in 第二の姿. Otherwise
+                        ' it swaps back to 生きる画像. The two 50 px shifts cancel each other.
                         If h_enemy.画像.Height = 50 Then
                             速度_y = -30
-                            h_enemy.画像 = Form1.敵の画像(h_enemy.種類, 2)
+                            h_enemy.画像 = Form1.敵の画像(h_enemy.種類, c_enemy.第二の姿)
                             h_enemy.y = h_enemy.y - 50
                             y = y - 50
                         Else
-                            h_enemy.画像 = Form1.敵の画像(h_enemy.種類, 0)
+                            h_enemy.画像 = Form1.敵の画像(h_enemy.種類, c_enemy.生きる画像)
                             h_enemy.y = h_enemy.y + 50
                         End If
                     End If
@@ -188,18 +188,18 @@ Public Class c_iea
                     If h_enemy.乗れる判定 = 1 Then
                         速度_y = 1.7
                         着地中 = 1
-                        If Not ((h_enemy.動きの種類 = 3) And (h_enemy.動き出すまでの時間 > 0)) Then
+                        If Not ((h_enemy.動きの種類 = c_enemy.放物線) And (h_enemy.動き出すまでの時間 > 0)) Then
                             x = x + h_enemy.左右移動方向
                             y = y + h_enemy.上下移動方向
                         End If
                     ElseIf h_enemy.乗れる判定 = 2 Then
                         If h_enemy.画像.Height = 50 Then
                             速度_y = -30
-                            h_enemy.画像 = Form1.敵の画像(h_enemy.種類, 2)
+                            h_enemy.画像 = Form1.敵の画像(h_enemy.種類, c_enemy.第二の姿)
                             h_enemy.y = h_enemy.y - 50
                             y = y - 50
                         Else
-                            h_enemy.画像 = Form1.敵の画像(h_enemy.種類, 0)
+                            h_enemy.画像 = Form1.敵の画像(h_enemy.種類, c_enemy.生きる画像)
                             h_enemy.y = h_enemy.y + 50
                         End If
                     End If
@@ -209,20 +209,20 @@ Public Class c_iea
                     速度_y = 0
                 End If
             End If
-            ' These run on any touch after the collision response. Case 7 has no 生存確認 check. Stage
+            ' These run on any touch after the collision response. The goal's case has no 生存確認 check. Stage
             ' 2 awards 100000 per remaining life, so 3 lives gives 300000.
             Select Case h_enemy.種類
-                Case 2
-                    If h_enemy.生存確認 = 0 Then
+                Case c_enemy.アイテム１
+                    If h_enemy.生存確認 = c_enemy.生きてる Then
                         パワーアップ状態 = パワーアップ
                         h_enemy.消滅処理()
                     End If
-                Case 21
-                    If h_enemy.生存確認 = 0 Then
+                Case c_enemy.じぞう
+                    If h_enemy.生存確認 = c_enemy.生きてる Then
                         Form1.スコア += 50000
                         h_enemy.消滅処理()
                     End If
-                Case 7
+                Case c_enemy.ゴール
                     If Form1.面 = 1 Then
                         Form1.メッセージ.Visible = True
                         Form1.スコア += 500
@@ -239,11 +239,11 @@ Public Class c_iea
     Sub 踏んだぜ(ByVal h_enemy As c_enemy)          '敵の上から乗った時
         ' Only the hero's bottom 1 px row against the enemy's top 30 px counts as a stomp. Scores
         ' match c_weapon.
-        If Form1.ゲームモード = 1 And h_enemy.生存確認 = 0 _
+        If Form1.ゲームモード = 1 And h_enemy.生存確認 = c_enemy.生きてる _
             And h_enemy.踏んで倒せるか判定 = 1 And Form1.範囲接触判定(x, y + (画像(パワーアップ状態, 画像の状態).Height - 1), 画像(パワーアップ状態, 画像の状態).Width, 1, _
             h_enemy.x, h_enemy.y, h_enemy.画像.Width, 30) = 1 Then      '敵の上から乗った場合
             '踏んで倒せる敵（踏んで倒せる敵に数値を設定する）
-            If h_enemy.生存確認 = 0 Then
+            If h_enemy.生存確認 = c_enemy.生きてる Then
                 '敵の消滅処理
                 h_enemy.死亡処理()
 
@@ -251,9 +251,9 @@ Public Class c_iea
                 ジャンプ(-21, 0)
 
                 'スコア
-                If h_enemy.種類 = 16 Then
+                If h_enemy.種類 = c_enemy.ツチノコ Then
                     Form1.スコア += 10000
-                ElseIf h_enemy.種類 = 18 Then
+                ElseIf h_enemy.種類 = c_enemy.お姉さま Then
                     Form1.スコア += 5000
                 Else
                     Form1.スコア += 100
@@ -268,7 +268,7 @@ Public Class c_iea
         ' Only the hero's top 1 px row, while rising, against the enemy's bottom 30 px counts.
         If Form1.ゲームモード = 1 And h_enemy.突いて倒せるか判定 = 1 And Form1.範囲接触判定(x, y, 画像(パワーアップ状態, 画像の状態).Width, 1, _
             h_enemy.x, h_enemy.y + h_enemy.画像.Height - 30, h_enemy.画像.Width, 30) = 1 And 速度_y < 0 Then
-            If h_enemy.生存確認 = 0 Then
+            If h_enemy.生存確認 = c_enemy.生きてる Then
                 '敵に消滅処理
                 h_enemy.消滅処理()
 
@@ -276,10 +276,9 @@ Public Class c_iea
                 Form1.スコア += 100
                 速度_y = 0
                 y = h_enemy.y + h_enemy.画像.Height
-                If h_enemy.動きの種類 = 5 Then
-                    ' Movement type 5 sets 生存確認 = 0 on the enemy it names, the value the checks
-                    ' treat as present.
-                    Form1.enemy(h_enemy.出てくる敵の番号).生存確認 = 0
+                If h_enemy.動きの種類 = c_enemy.壊すと出てくる Then
+                    ' 壊すと出てくる reveals the enemy it names by setting it to 生きてる.
+                    Form1.enemy(h_enemy.出てくる敵の番号).生存確認 = c_enemy.生きてる
                 End If
             End If
         End If

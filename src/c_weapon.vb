@@ -60,16 +60,16 @@ Public Class c_weapon
     End Sub
 
     Sub 当たり判定(ByVal h_enemy As c_enemy)
-        If 発射確認 = 1 And h_enemy.生存確認 = 0 Then
+        If 発射確認 = 1 And h_enemy.生存確認 = c_enemy.生きてる Then
             If Form1.範囲接触判定(x, y, 画像.Width, 画像.Height, h_enemy.x, h_enemy.y, h_enemy.画像.Width, h_enemy.画像.Height) = 1 Then
                 '敵に弾が当たった場合
                 If h_enemy.耐久力 > 0 Then
                     h_enemy.耐久力 = h_enemy.耐久力 - 1
                     If h_enemy.耐久力 = 0 Then
                         h_enemy.死亡処理()
-                        If h_enemy.種類 = 16 Then
+                        If h_enemy.種類 = c_enemy.ツチノコ Then
                             Form1.スコア += 10000
-                        ElseIf h_enemy.種類 = 18 Then
+                        ElseIf h_enemy.種類 = c_enemy.お姉さま Then
                             Form1.スコア += 5000
                         Else
                             Form1.スコア += 100
