@@ -9,10 +9,10 @@ Public Class c_enemy
     '種類毎に異なる画像を持つので、重複を避ける為、
     '配列「敵の画像」を初期化する時と合わせて変更する事
 
-    Public Const くま As Integer = 0
     ''' <summary>
     ''' These values index 敵の画像 and Form1.敵のパラメーター.
     ''' </summary>
+    Public Const くま As Integer = 0
     Public Const 地面 As Integer = 1
     Public Const アイテム１ As Integer = 2
     Public Const だんご３兄弟 As Integer = 3
@@ -139,13 +139,13 @@ Public Class c_enemy
     Public 接触判定あり As Integer
     Public 自分が接触判定するか As Integer
 
-        ''' <summary>
-        ''' Return values of 接触判定.
-        ''' </summary>
-        Public Const 接触なし As Integer = 0
-        Public Const 左右接触 As Integer = 1
-        Public Const 下接触 As Integer = 2
-        Public Const 上接触 As Integer = 3
+    ''' <summary>
+    ''' Return values of 接触判定.
+    ''' </summary>
+    Public Const 接触なし As Integer = 0
+    Public Const 左右接触 As Integer = 1
+    Public Const 下接触 As Integer = 2
+    Public Const 上接触 As Integer = 3
 
 
     ''' <summary>
@@ -475,7 +475,7 @@ Public Class c_enemy
             Case 左右接触
                 Select Case 動きの種類
 
-            Case 上下左右動作
+                    Case 上下左右動作
                         If 生存確認 = 生きてる Then
                             左右移動方向 = -左右移動方向
                         End If
